@@ -115,7 +115,7 @@ Public Class OPIntrastateDualParticipation
             Me.cboFilterByClinic.ValueMember = "ID"
             ' Clinics are chosen by the agency's position in the list, not by its ID. The agency
             ' list order must match the presenter's clinic lists.
-            Me.cboFilterByClinic.DataSource = Me._presenter.Clinics(Me.cboLocalAgency.SelectedIndex)
+            Me.cboFilterByClinic.DataSource = Me._presenter.ClinicsInLA(Me.cboLocalAgency.SelectedIndex)
         Else
             ' With no agency selected, the clinic list is emptied instead of keeping another
             ' agency's clinics.

@@ -1,0 +1,69 @@
+Namespace TALMEBEX.Infrastructure.Control
+
+    Public Enum AcceptedType
+        [String]
+    End Enum
+
+    ''' <summary>Keeps the per-control input settings of a screen's controls.</summary>
+    Public Class WICExtender
+        Inherits Component
+
+        Private ReadOnly _values As New Dictionary(Of String, Object)
+
+        Public Sub New(ByVal container As IContainer)
+            container.Add(Me)
+        End Sub
+
+        Private Sub SetValue(ByVal control As System.Windows.Forms.Control, ByVal name As String, ByVal value As Object)
+            _values(control.GetHashCode() & "." & name) = value
+        End Sub
+
+        Public Sub SetNeverResize(ByVal control As System.Windows.Forms.Control, ByVal value As Boolean)
+            SetValue(control, "NeverResize", value)
+        End Sub
+
+        Public Sub SetRequired(ByVal control As System.Windows.Forms.Control, ByVal value As Boolean)
+            SetValue(control, "Required", value)
+        End Sub
+
+        Public Sub SetCanBeNegative(ByVal control As System.Windows.Forms.Control, ByVal value As Boolean)
+            SetValue(control, "CanBeNegative", value)
+        End Sub
+
+        Public Sub SetIntegerLength(ByVal control As System.Windows.Forms.Control, ByVal value As Byte)
+            SetValue(control, "IntegerLength", value)
+        End Sub
+
+        Public Sub SetValueType(ByVal control As System.Windows.Forms.Control, ByVal value As AcceptedType)
+            SetValue(control, "ValueType", value)
+        End Sub
+
+        Public Sub SetToggle(ByVal control As System.Windows.Forms.Control, ByVal value As Boolean)
+            SetValue(control, "Toggle", value)
+        End Sub
+    End Class
+
+    Public Class WICDataGridView
+        Inherits DataGridView
+
+        Public Property AddRowButton() As Button
+        Public Property RemoveRowButton() As Button
+        Public Property RowEditing() As Integer
+        Public Property RowValid() As Boolean
+
+        Public Sub SetGridStyle()
+            Me.BorderStyle = BorderStyle.FixedSingle
+        End Sub
+    End Class
+
+    Public Class WICComboBox
+        Inherits ComboBox
+
+        Public Property AllowNull() As Boolean
+        Public Property MyActiveList() As Object
+        Public Property MyList() As Object
+        Public Property [ReadOnly]() As Boolean
+        Public Property Type() As AcceptedType
+    End Class
+
+End Namespace

@@ -54,6 +54,29 @@ Namespace TALMEBEX.Infrastructure.Control
         Public Sub SetGridStyle()
             Me.BorderStyle = BorderStyle.FixedSingle
         End Sub
+
+        Protected Overrides Sub OnDataSourceChanged(ByVal e As System.EventArgs)
+            MyBase.OnDataSourceChanged(e)
+            Dim source As BindingSource = TryCast(DataSource, BindingSource)
+            If source IsNot Nothing Then
+                RemoveHandler source.DataSourceChanged, AddressOf Rebind
+                AddHandler source.DataSourceChanged, AddressOf Rebind
+            End If
+        End Sub
+
+        ''' <summary>A value the grid pushes into a bound row is announced as a change of that row, as the binding source does on Windows.</summary>
+        Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
+            MyBase.OnCellValueChanged(e)
+            Dim source As BindingSource = TryCast(DataSource, BindingSource)
+            If source IsNot Nothing AndAlso e.RowIndex >= 0 AndAlso e.RowIndex < source.Count Then source.ResetItem(e.RowIndex)
+        End Sub
+
+        ''' <summary>Mono's grid keeps the columns mapped to the binding source's first list; binding again maps them to the new one.</summary>
+        Private Sub Rebind(ByVal sender As Object, ByVal e As System.EventArgs)
+            If sender IsNot DataSource Then Return
+            DataSource = Nothing
+            DataSource = sender
+        End Sub
     End Class
 
     Public Class WICComboBox

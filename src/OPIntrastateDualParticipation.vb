@@ -568,7 +568,8 @@ Public Class OPIntrastateDualParticipation
         Me.grdIntrastateDualParticipation.RowValid = True
         Me._presenter.showStatusBarMessage("Ready", Cursors.Default)
         ' Stays disabled until the grid is emptied again. SetButtonState enables Get Data only
-        ' when there are no rows.
+        ' when there are no rows, and Print when there are.
+        Call SetButtonState()
         btnGetData.Enabled = False
 
     End Sub

@@ -62,7 +62,7 @@ Namespace TALMEBEX.LAClinicCountiesController.Interface.BusinessEntities
     Public Class cClinicList
         Public Property ID() As Guid
         Public Property LA_ID() As Guid
-        Public Property ClinicFFID_ClinicName() As String
+        Public Property ClinicFFID_ClinicName() As String = String.Empty
     End Class
 
     Public Class cLocalAgency

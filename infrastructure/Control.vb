@@ -66,10 +66,40 @@ Namespace TALMEBEX.Infrastructure.Control
 
         ''' <summary>A value the grid pushes into a bound row is announced as a change of that row, as the binding source does on Windows.</summary>
         Protected Overrides Sub OnCellValueChanged(ByVal e As DataGridViewCellEventArgs)
+            ' Mono's combo box cells store the text chosen: the value of that item is stored instead, as on Windows.
+            Dim column As DataGridViewComboBoxColumn = If(e.ColumnIndex < 0, Nothing, TryCast(Columns(e.ColumnIndex), DataGridViewComboBoxColumn))
+            Dim item As Object = If(column Is Nothing OrElse e.RowIndex < 0, Nothing, FindItem(column, column.DisplayMember, Me(e.ColumnIndex, e.RowIndex).Value))
+            If item IsNot Nothing Then
+                Me(e.ColumnIndex, e.RowIndex).Value = Member(item, column.ValueMember)
+                Return
+            End If
             MyBase.OnCellValueChanged(e)
             Dim source As BindingSource = TryCast(DataSource, BindingSource)
             If source IsNot Nothing AndAlso e.RowIndex >= 0 AndAlso e.RowIndex < source.Count Then source.ResetItem(e.RowIndex)
         End Sub
+
+        ''' <summary>Mono's combo box cells show their value as it is: it is shown through the column's list, as on Windows.</summary>
+        Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
+            Dim column As DataGridViewComboBoxColumn = TryCast(Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+            Dim item As Object = If(column Is Nothing, Nothing, FindItem(column, column.ValueMember, e.Value))
+            If item IsNot Nothing Then
+                e.Value = Member(item, column.DisplayMember)
+                e.FormattingApplied = True
+            End If
+            MyBase.OnCellFormatting(e)
+        End Sub
+
+        Private Shared Function FindItem(ByVal column As DataGridViewComboBoxColumn, ByVal memberName As String, ByVal value As Object) As Object
+            If column.DataSource Is Nothing OrElse value Is Nothing Then Return Nothing
+            For Each item As Object In CType(ListBindingHelper.GetList(column.DataSource), IList)
+                If Equals(Member(item, memberName), value) Then Return item
+            Next
+            Return Nothing
+        End Function
+
+        Private Shared Function Member(ByVal item As Object, ByVal memberName As String) As Object
+            Return TypeDescriptor.GetProperties(item)(memberName).GetValue(item)
+        End Function
 
         ''' <summary>Mono's grid keeps the columns mapped to the binding source's first list; binding again maps them to the new one.</summary>
         Private Sub Rebind(ByVal sender As Object, ByVal e As System.EventArgs)

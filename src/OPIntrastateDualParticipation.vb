@@ -72,6 +72,8 @@ Public Class OPIntrastateDualParticipation
         Me.cboLocalAgency.ValueMember = "ID"
         Me.cboLocalAgency.DataSource = Me._presenter.LocalAgencies
         bsReason.DataSource = Me._presenter.Reasons
+        ' Mono's BindingSource drops its DataMember when the DataSource changes.
+        bsReason.DataMember = "cCodeList"
         ' The agency is selected before the clinics are loaded, because LoadClinicNames reads the
         ' agency's SelectedIndex.
         Me.cboLocalAgency.SelectedValue = Me._presenter.Agency

@@ -99,7 +99,8 @@ Public Class ShellDriver
         ElseIf Grid.EditingControl IsNot Nothing Then
             Grid.EditingControl.Text = CStr(value)
         Else
-            Grid.CurrentCell.Value = value
+            CType(Grid.CurrentCell, IDataGridViewEditingCell).EditingCellFormattedValue = value
+            Grid.NotifyCurrentCellDirty(True)
         End If
         Grid.EndEdit()
         Grid.CurrentCell = Nothing
@@ -135,7 +136,7 @@ Public Class MessageBoxAnswer
                                     For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
                                         If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
                                             Dim field = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                            Texts.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))))
+                                            Texts.Add(If(field Is Nothing, f.Text, CStr(field.GetValue(f))).Trim())
                                             f.DialogResult = answer
                                         End If
                                     Next

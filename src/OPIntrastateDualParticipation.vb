@@ -249,11 +249,15 @@ Public Class OPIntrastateDualParticipation
         If _TotalNoOfPages = 0 Then
             _TotalNoOfPages = 1
         End If
-        PrintDocument1.DefaultPageSettings.Landscape = True
+        ' Mono lays every page out in the orientation the document starts with, and the pages are
+        ' portrait (see QueryPageSettings).
+        PrintDocument1.DefaultPageSettings.Landscape = False
 
     End Sub
     Private Sub _printDocument_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim reasonDict As Dictionary(Of String, String) = Me._presenter.ReasonDesc
+        ' Mono's printer graphics measure in points while they report hundredths of an inch.
+        If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not PrintDocument1.PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
 
         Dim myPen2 As New Pen(System.Drawing.Color.White, 1)
 
@@ -460,6 +464,8 @@ Public Class OPIntrastateDualParticipation
         Dim RowRectangle As RectangleF = New RectangleF(nStart, headertop, nWidth, Headerheight)
         Dim strFormat As StringFormat = New StringFormat()
         strFormat.Alignment = StringAlignment.Center
+        ' Mono's printer graphics keep the clip of a layout rectangle, which would hide all text drawn after it.
+        strFormat.FormatFlags = StringFormatFlags.NoClip
 
         e.Graphics.DrawString(HeaderName.ToString().Trim(), headerFont, headerBrush, RowRectangle, strFormat)
     End Sub
@@ -471,6 +477,8 @@ Public Class OPIntrastateDualParticipation
         Dim mOffset As Integer = 2
         Dim bodyRowRectangle As RectangleF = New RectangleF(nStart, nTop, nWidth, rowsBodyHeight)
         Dim bodyStrFormat As StringFormat = New StringFormat()
+        ' Mono's printer graphics keep the clip of a layout rectangle, which would hide all text drawn after it.
+        bodyStrFormat.FormatFlags = StringFormatFlags.NoClip
         Dim mText As String
         Dim rectF As SizeF
 
@@ -512,6 +520,8 @@ Public Class OPIntrastateDualParticipation
         Dim strPage As String
         strPage = String.Format("Page {0} of {1}", iCurrentPage.ToString(), Me._TotalNoOfPages.ToString())
         strFormat.Alignment = StringAlignment.Center
+        ' Mono's printer graphics keep the clip of a layout rectangle, which would hide all text drawn after it.
+        strFormat.FormatFlags = StringFormatFlags.NoClip
         e.Graphics.DrawString(strPage, hederFont, headerBrush, printRow, strFormat)
     End Sub
     Private Sub DrawHeader(ByVal e As PrintPageEventArgs)
@@ -520,6 +530,8 @@ Public Class OPIntrastateDualParticipation
         Dim headerBrush As Brush = New SolidBrush(Color.Black)
         Dim strFormat As StringFormat = New StringFormat()
         strFormat.Alignment = StringAlignment.Center
+        ' Mono's printer graphics keep the clip of a layout rectangle, which would hide all text drawn after it.
+        strFormat.FormatFlags = StringFormatFlags.NoClip
         Dim printRow As RectangleF = New RectangleF(50, 40, 750, rowsHeaderHeight)
 
         e.Graphics.DrawString("Intrastate Dual Participation Listing", hederFont, headerBrush, printRow, strFormat)

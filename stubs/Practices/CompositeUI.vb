@@ -65,6 +65,15 @@ Namespace Microsoft.Practices.CompositeUI
             End Get
         End Property
 
+        ''' <summary>This work item or the nearest parent for which has is true; Nothing when none is.</summary>
+        Friend Function Holder(ByVal has As Func(Of WorkItem, Boolean)) As WorkItem
+            Dim w As WorkItem = Me
+            While w IsNot Nothing AndAlso Not has(w)
+                w = w.Parent
+            End While
+            Return w
+        End Function
+
         Friend Sub SetParent(ByVal parent As WorkItem)
             _parent = parent
         End Sub
@@ -124,11 +133,8 @@ Namespace Microsoft.Practices.CompositeUI
         End Function
 
         Public Function [Get](ByVal type As Type, ByVal ensureExists As Boolean) As Object
-            Dim w As WorkItem = _owner
-            While w IsNot Nothing
-                If w.Services._services.ContainsKey(type) Then Return w.Services._services(type)
-                w = w.Parent
-            End While
+            Dim holder As WorkItem = _owner.Holder(Function(w) w.Services._services.ContainsKey(type))
+            If holder IsNot Nothing Then Return holder.Services._services(type)
             If ensureExists Then Throw New InvalidOperationException("Service not found: " & type.FullName)
             Return Nothing
         End Function
@@ -192,11 +198,8 @@ Namespace Microsoft.Practices.CompositeUI
 
         Default Public ReadOnly Property Item(ByVal name As String) As IWorkspace
             Get
-                Dim w As WorkItem = _owner
-                While w IsNot Nothing
-                    If w.Workspaces._workspaces.ContainsKey(name) Then Return w.Workspaces._workspaces(name)
-                    w = w.Parent
-                End While
+                Dim holder As WorkItem = _owner.Holder(Function(w) w.Workspaces._workspaces.ContainsKey(name))
+                If holder IsNot Nothing Then Return holder.Workspaces._workspaces(name)
                 Throw New KeyNotFoundException("Workspace not found: " & name)
             End Get
         End Property
@@ -216,11 +219,8 @@ Namespace Microsoft.Practices.CompositeUI
 
         Default Public ReadOnly Property Item(ByVal name As String) As UIExtensionSite
             Get
-                Dim w As WorkItem = _owner
-                While w IsNot Nothing
-                    If w.UIExtensionSites._sites.ContainsKey(name) Then Return w.UIExtensionSites._sites(name)
-                    w = w.Parent
-                End While
+                Dim holder As WorkItem = _owner.Holder(Function(w) w.UIExtensionSites._sites.ContainsKey(name))
+                If holder IsNot Nothing Then Return holder.UIExtensionSites._sites(name)
                 Throw New KeyNotFoundException("UI extension site not found: " & name)
             End Get
         End Property

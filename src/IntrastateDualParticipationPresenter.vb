@@ -385,7 +385,7 @@ Public Class IntrastateDualParticipationPresenter
     Function setAccess() As Boolean
         setAccess = False
         ' Any level other than None counts as access.
-        If (Me.GetExecutePermissionLevel("Time Study Entry - Clinic Supervisor") <> TALMEBEX.Infrastructure.Interface.Level.None) Then
+        If (Me.GetExecutePermissionLevel("Intrastate Dual Participation") <> TALMEBEX.Infrastructure.Interface.Level.None) Then
             setAccess = True
         End If
     End Function
@@ -552,7 +552,6 @@ Public Class IntrastateDualParticipationPresenter
     ''' Method compares the unsaved changes in the UI to the biz entity to see if any changes have been made..
     ''' Asks the user if he wants to save or not if there are unsaved changes.
     ''' </summary>
-    <EventSubscription("Close", Thread:=ThreadOption.UserInterface)> _
     Protected Friend Function CheckAndSave() As Boolean
         View.SetFocus()
         CheckAndSave = True

@@ -262,6 +262,7 @@ Public Class OPIntrastateDualParticipation
         Dim myPen2 As New Pen(System.Drawing.Color.White, 1)
 
         e.Graphics.DrawLine(myPen2, 117, 50, 117, 759)
+        myPen2.Dispose()
 
         ' Initialize local variables
         Dim sMsg As String
@@ -274,6 +275,7 @@ Public Class OPIntrastateDualParticipation
         sMsg = "Grid"
         sMsgFont = New Font("Arial", 10, System.Drawing.FontStyle.Bold)
         rectF = e.Graphics.MeasureString(sMsg, sMsgFont)
+        sMsgFont.Dispose()
         yPos = CShort(e.MarginBounds.Top + rectF.Height + 15)
 
         'Draw Report Header Information  
@@ -401,6 +403,7 @@ Public Class OPIntrastateDualParticipation
                         lPos = lPos + 10
 
                     Next
+                    sFont.Dispose()
 
 
                 End If
@@ -468,6 +471,9 @@ Public Class OPIntrastateDualParticipation
         strFormat.FormatFlags = StringFormatFlags.NoClip
 
         e.Graphics.DrawString(HeaderName.ToString().Trim(), headerFont, headerBrush, RowRectangle, strFormat)
+        headerFont.Dispose()
+        headerBrush.Dispose()
+        strFormat.Dispose()
     End Sub
     Private Sub DrawBodyText(ByVal nStart As Integer, ByVal nWidth As Short, ByVal nTop As Short, ByVal CellValue As String, ByVal e As PrintPageEventArgs, ByVal nAlign As Short)
         Dim rowsBodyHeight As Short = 20
@@ -499,13 +505,16 @@ Public Class OPIntrastateDualParticipation
         ' not wrap the text first.
         Do Until rectF.Width < nWidth
 
-            mText = CellValue.Trim.Substring(0, CellValue.Length - mOffset) & "..."
+            mText = CellValue.Trim.Substring(0, CellValue.Trim.Length - mOffset) & "..."
             rectF = e.Graphics.MeasureString(mText, bodyFont, nWidth + 100)
             mOffset += 1
         Loop
 
 
         e.Graphics.DrawString(mText, bodyFont, rowsBodyBrush, bodyRowRectangle, bodyStrFormat)
+        bodyFont.Dispose()
+        rowsBodyBrush.Dispose()
+        bodyStrFormat.Dispose()
 
     End Sub
     Private Sub DrawFooter(ByVal e As PrintPageEventArgs, ByVal iCurrentPage As Integer)
@@ -523,6 +532,9 @@ Public Class OPIntrastateDualParticipation
         ' Mono's printer graphics keep the clip of a layout rectangle, which would hide all text drawn after it.
         strFormat.FormatFlags = StringFormatFlags.NoClip
         e.Graphics.DrawString(strPage, hederFont, headerBrush, printRow, strFormat)
+        hederFont.Dispose()
+        headerBrush.Dispose()
+        strFormat.Dispose()
     End Sub
     Private Sub DrawHeader(ByVal e As PrintPageEventArgs)
         Dim rowsHeaderHeight As Short = 20
@@ -539,6 +551,9 @@ Public Class OPIntrastateDualParticipation
 
         ' Prints the UTC date, which can differ from the local date near midnight.
         e.Graphics.DrawString(DateTime.UtcNow.Date.ToString(), hederFont, headerBrush, printRow, strFormat)
+        hederFont.Dispose()
+        headerBrush.Dispose()
+        strFormat.Dispose()
     End Sub
 
     ''' <summary>

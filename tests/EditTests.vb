@@ -136,6 +136,8 @@ Public Class EditTests
         Dim copies = Sub(data As XDocument)
                          Dim records = data.Root.<DualParticipations>.Single()
                          Dim first = records.<Record>.First()
+                         ' A name with spaces around it and wider than its column is cut with "...".
+                         first.<Person1>.Single().@name = "    SMITH-WORTHINGTON-FAIRWEATHER, JANE ELIZABETH ALEXANDRA    "
                          For i As Integer = 1 To 32
                              Dim copy As New XElement(first)
                              copy.@id = Guid.NewGuid().ToString()
@@ -191,10 +193,10 @@ Public Class EditTests
     Public Sub PermissionCallsAnswerFromTheSecurityService()
         Using driver As New ShellDriver()
             driver.OpenScreen()
-            Assert.Equal(Level.Self, driver.Presenter.GetExecutePermissionLevel("Time Study Entry - Clinic Supervisor"))
+            Assert.Equal(Level.Self, driver.Presenter.GetExecutePermissionLevel("Intrastate Dual Participation"))
             Assert.True(driver.Presenter.setAccess())
         End Using
-        Using driver As New ShellDriver(Sub(data) data.Root.<Permissions>.<Execute>.Remove())
+        Using driver As New ShellDriver(Sub(data) data.Root.<Permissions>.<Execute>.Single().@view = "Time Study Entry - Clinic Supervisor")
             driver.OpenScreen()
             Assert.False(driver.Presenter.setAccess())
         End Using

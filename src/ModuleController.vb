@@ -44,7 +44,7 @@ Public Class ModuleController
     ''' thread.
     ''' </summary>
     <EventSubscription("Intrastate Dual Participation", Thread:=ThreadOption.UserInterface)> _
-    Public Sub OnShowShowusers(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub OnShowIntrastateDualParticipation(ByVal sender As Object, ByVal e As EventArgs)
         Dim view As OPIntrastateDualParticipation = ShowViewInWorkspace(Of OPIntrastateDualParticipation)("MainWorkspace")
         ' Removing the view from SmartParts once shown stops this work item from holding it.
         WorkItem.SmartParts.Remove(view)

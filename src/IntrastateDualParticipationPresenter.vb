@@ -522,11 +522,11 @@ Public Class IntrastateDualParticipationPresenter
                 ' The cutoff is recomputed from the clock rather than reused from the fetch,
                 ' so a save made much later sends a later date than the one the rows were
                 ' loaded with.
-                Dim CashCountDateLimit As Date = Microsoft.VisualBasic.Now.AddDays(-DualLimitDate)
+                Dim DualLimitViewDate As Date = Microsoft.VisualBasic.Now.AddDays(-DualLimitDate)
 
                 ' The dataset returned by the save call replaces the local one. Rows dropped
                 ' by RemoveUnchanged are not kept; the grid shows only what this call returns.
-                Dim DualParticipantDatasetEntity As TALMEBEX.Services.Operations.BusinessObjects.DualParticipationDatasetEntity = _operationService.SaveDualParticipation(_translator.Translate(Of TALMEBEX.Services.Operations.BusinessObjects.DualParticipationDatasetEntity)(_DualParticipationDataSetEntity), CashCountDateLimit, _Agency, _Clinic, _ResolvedIndicator)
+                Dim DualParticipantDatasetEntity As TALMEBEX.Services.Operations.BusinessObjects.DualParticipationDatasetEntity = _operationService.SaveDualParticipation(_translator.Translate(Of TALMEBEX.Services.Operations.BusinessObjects.DualParticipationDatasetEntity)(_DualParticipationDataSetEntity), DualLimitViewDate, _Agency, _Clinic, _ResolvedIndicator)
                 _DualParticipationDataSetEntity = _translator.Translate(Of cDualParticipationDatasetEntity)(DualParticipantDatasetEntity)
 
                 FilterDataSets()

@@ -192,32 +192,32 @@ Public Class OPIntrastateDualParticipation
     Private Sub grdIntrastateDualParticipation_RowEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdIntrastateDualParticipation.RowEnter
         If Not Me._presenter.Data Is Nothing Then
             If Me._presenter.Data.cFilteredDualParticipationList.Count > 0 Then
-                Dim aDualParticipum As TALMEBEX.IntrastateDualParticipation.Interface.BusinessEntities.cDualParticipation
+                Dim aDualParticipation As TALMEBEX.IntrastateDualParticipation.Interface.BusinessEntities.cDualParticipation
                 ' The grid row index is used directly as an index into the filtered list. Grid
                 ' rows must stay in the same order as that list.
-                aDualParticipum = Me._presenter.Data.cFilteredDualParticipationList(e.RowIndex)
+                aDualParticipation = Me._presenter.Data.cFilteredDualParticipationList(e.RowIndex)
 
-                If (Not aDualParticipum.AccessChecked) Then
+                If (Not aDualParticipation.AccessChecked) Then
                     Dim unitAccess As Infrastructure.Interface.IUnitAccess = Nothing
 
                     ' Start as not editable. Edit rights come from the first agency and clinic. If
                     ' that check returns an access object without edit rights, the second pair is
                     ' checked. If the second check returns Nothing, the row stays read-only. The
                     ' result is cached through AccessChecked, so each record is checked only once.
-                    aDualParticipum.CanEdit = False
-                    unitAccess = Me._presenter.setSecurity("Intrastate Dual Participation", aDualParticipum.LA1_ID, aDualParticipum.Cln1_ID)
+                    aDualParticipation.CanEdit = False
+                    unitAccess = Me._presenter.setSecurity("Intrastate Dual Participation", aDualParticipation.LA1_ID, aDualParticipation.Cln1_ID)
 
 
                     If unitAccess IsNot Nothing AndAlso Not unitAccess.CanEdit Then
-                        unitAccess = Me._presenter.setSecurity("Intrastate Dual Participation", aDualParticipum.LA2_ID, aDualParticipum.Cln2_ID)
+                        unitAccess = Me._presenter.setSecurity("Intrastate Dual Participation", aDualParticipation.LA2_ID, aDualParticipation.Cln2_ID)
                     End If
                     If Not unitAccess Is Nothing Then
-                        aDualParticipum.CanEdit = unitAccess.CanEdit
+                        aDualParticipation.CanEdit = unitAccess.CanEdit
                     End If
-                    aDualParticipum.AccessChecked = True
+                    aDualParticipation.AccessChecked = True
                 End If
 
-                Me.grdIntrastateDualParticipation.Rows(e.RowIndex).ReadOnly = Not aDualParticipum.CanEdit
+                Me.grdIntrastateDualParticipation.Rows(e.RowIndex).ReadOnly = Not aDualParticipation.CanEdit
             End If
         End If
     End Sub
@@ -254,7 +254,7 @@ Public Class OPIntrastateDualParticipation
         PrintDocument1.DefaultPageSettings.Landscape = False
 
     End Sub
-    Private Sub _printDocument_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim reasonDict As Dictionary(Of String, String) = Me._presenter.ReasonDesc
         ' Mono's printer graphics measure in points while they report hundredths of an inch.
         If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso Not PrintDocument1.PrintController.IsPreview Then e.Graphics.ScaleTransform(0.72F, 0.72F)
@@ -306,7 +306,7 @@ Public Class OPIntrastateDualParticipation
         Dim resolvedStart As Short = CShort(matchDateStart + matchDateColumnWidth)
         Dim reasonStart As Short = CShort(resolvedStart + resolvedColumnWidth)
         yPos = CShort(e.MarginBounds.Top + 125)
-        DrawHeaderText(namestart, 100, "Name #1/Name #2".ToString(), e)
+        DrawHeaderText(namestart, 100, "Name #1/Name #2", e)
         DrawHeaderText(clinicStart, clinicColumnWidth, "Clinic", e)
         DrawHeaderText(familyStart, familyColumnWidth, "Family ID", e)
         DrawHeaderText(personStart, personColumnWidth, "Person ID", e)
@@ -470,7 +470,7 @@ Public Class OPIntrastateDualParticipation
         ' Mono's printer graphics keep the clip of a layout rectangle, which would hide all text drawn after it.
         strFormat.FormatFlags = StringFormatFlags.NoClip
 
-        e.Graphics.DrawString(HeaderName.ToString().Trim(), headerFont, headerBrush, RowRectangle, strFormat)
+        e.Graphics.DrawString(HeaderName.Trim(), headerFont, headerBrush, RowRectangle, strFormat)
         headerFont.Dispose()
         headerBrush.Dispose()
         strFormat.Dispose()
@@ -520,7 +520,7 @@ Public Class OPIntrastateDualParticipation
     Private Sub DrawFooter(ByVal e As PrintPageEventArgs, ByVal iCurrentPage As Integer)
         Dim rowsHeaderHeight As Short = 20
         Dim footerTop As Short = CShort(e.MarginBounds.Top + 100)
-        Dim hederFont As Font = New Font("Arial", 7, System.Drawing.FontStyle.Bold)
+        Dim headerFont As Font = New Font("Arial", 7, System.Drawing.FontStyle.Bold)
         Dim headerBrush As Brush = New SolidBrush(Color.Black)
 
         ' Fixed position, not taken from the margins.
@@ -531,14 +531,14 @@ Public Class OPIntrastateDualParticipation
         strFormat.Alignment = StringAlignment.Center
         ' Mono's printer graphics keep the clip of a layout rectangle, which would hide all text drawn after it.
         strFormat.FormatFlags = StringFormatFlags.NoClip
-        e.Graphics.DrawString(strPage, hederFont, headerBrush, printRow, strFormat)
-        hederFont.Dispose()
+        e.Graphics.DrawString(strPage, headerFont, headerBrush, printRow, strFormat)
+        headerFont.Dispose()
         headerBrush.Dispose()
         strFormat.Dispose()
     End Sub
     Private Sub DrawHeader(ByVal e As PrintPageEventArgs)
         Dim rowsHeaderHeight As Short = 20
-        Dim hederFont As Font = New Font("Arial", 8, System.Drawing.FontStyle.Bold)
+        Dim headerFont As Font = New Font("Arial", 8, System.Drawing.FontStyle.Bold)
         Dim headerBrush As Brush = New SolidBrush(Color.Black)
         Dim strFormat As StringFormat = New StringFormat()
         strFormat.Alignment = StringAlignment.Center
@@ -546,12 +546,12 @@ Public Class OPIntrastateDualParticipation
         strFormat.FormatFlags = StringFormatFlags.NoClip
         Dim printRow As RectangleF = New RectangleF(50, 40, 750, rowsHeaderHeight)
 
-        e.Graphics.DrawString("Intrastate Dual Participation Listing", hederFont, headerBrush, printRow, strFormat)
+        e.Graphics.DrawString("Intrastate Dual Participation Listing", headerFont, headerBrush, printRow, strFormat)
         printRow = New RectangleF(50, 55, 750, rowsHeaderHeight)
 
         ' Prints the UTC date, which can differ from the local date near midnight.
-        e.Graphics.DrawString(DateTime.UtcNow.Date.ToString(), hederFont, headerBrush, printRow, strFormat)
-        hederFont.Dispose()
+        e.Graphics.DrawString(DateTime.UtcNow.Date.ToString(), headerFont, headerBrush, printRow, strFormat)
+        headerFont.Dispose()
         headerBrush.Dispose()
         strFormat.Dispose()
     End Sub
@@ -561,7 +561,7 @@ Public Class OPIntrastateDualParticipation
     ''' including the orientation. Margins are in hundredths of an inch, and a zero top margin puts
     ''' MarginBounds.Top at 0.
     ''' </summary>
-    Private Sub _printDocument_QueryPageSettings(ByVal sender As Object, ByVal e As QueryPageSettingsEventArgs) Handles PrintDocument1.QueryPageSettings
+    Private Sub PrintDocument1_QueryPageSettings(ByVal sender As Object, ByVal e As QueryPageSettingsEventArgs) Handles PrintDocument1.QueryPageSettings
         e.PageSettings.Margins.Top = 0
         e.PageSettings.Margins.Bottom = 40
         e.PageSettings.Margins.Right = 40
